@@ -130,7 +130,7 @@ Public Class Form1
         ' positions for the fill.
         PictureBox1.SizeMode = PictureBoxSizeMode.Normal
         ' Column 1 of gazou.dat is a file name under images\, relative to the working directory.
-        PictureBox1.Image = Image.FromFile("images\" & gazou(index, 1))
+        PictureBox1.Image = Image.FromFile(Path.Combine("images", gazou(index, 1)))
     End Sub
 
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
