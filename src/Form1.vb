@@ -260,6 +260,7 @@ Public Class Form1
             DeleteObject(hBrush)
             DeleteDC(hDC)
 
+            g.ReleaseHdc()
         End Using
         myPic.Image = New Bitmap(bmp)
     End Sub

@@ -69,4 +69,21 @@ Public Class Form1Tests
         Assert.Equal(BorderStyle.FixedSingle, Swatch(3).BorderStyle)
         Assert.Equal(BorderStyle.Fixed3D, Swatch(30).BorderStyle)
     End Sub
+
+    <Fact>
+    Public Sub ClickInsideAnOutlinedAreaFillsJustThatAreaOnceASwatchIsChosen()
+        Dim box = CType(Ctl("PictureBox1"), PictureBox)
+        CType(Ctl("ListBox1"), ListBox).SelectedIndex = 1
+        Dim picture = box.Image
+        Dim clickAt As New MouseEventArgs(MouseButtons.Left, 1, 100, 300, 0)
+        Raise(box, "OnMouseDown", clickAt)
+        Assert.Same(picture, box.Image)
+
+        Raise(Swatch(7), "OnClick", EventArgs.Empty)
+        Raise(box, "OnMouseDown", clickAt)
+        Dim filled = CType(box.Image, Bitmap)
+        Assert.Equal(Swatch(7).BackColor.ToArgb(), filled.GetPixel(100, 300).ToArgb())
+        Assert.Equal(Swatch(7).BackColor.ToArgb(), filled.GetPixel(310, 190).ToArgb())
+        Assert.Equal(Color.White.ToArgb(), filled.GetPixel(200, 120).ToArgb())
+    End Sub
 End Class
