@@ -3,8 +3,9 @@
 # the program ("bash run.sh"), under Xvfb where there is no display.
 set -e
 cd "$(dirname "$0")"
-pkgs="mono-complete libgdiplus xvfb xauth fonts-ipafont-gothic gcc"
+pkgs="mono-complete libgdiplus xvfb xauth fonts-ipafont-gothic gcc cups printer-driver-cups-pdf"
 dpkg -s $pkgs >/dev/null 2>&1 || { apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends $pkgs; }
+bash stubs/printer.sh
 dotnet build tests
 screen=(xvfb-run -a -s "-screen 0 1280x800x24")
 [ -z "$DISPLAY" ] || screen=()

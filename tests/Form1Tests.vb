@@ -86,4 +86,17 @@ Public Class Form1Tests
         Assert.Equal(Swatch(7).BackColor.ToArgb(), filled.GetPixel(310, 190).ToArgb())
         Assert.Equal(Color.White.ToArgb(), filled.GetPixel(200, 120).ToArgb())
     End Sub
+
+    <Fact>
+    Public Sub PrintDrawsThePictureOnOnePageAt85PercentOfTheBox()
+        CType(Ctl("ListBox1"), ListBox).SelectedIndex = 1
+        Dim document = CType(GetType(Form1).GetProperty("PrintDocument1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Printing.PrintDocument)
+        Dim preview As New Printing.PreviewPrintController()
+        document.PrintController = preview
+        CType(Ctl("Button2"), Button).PerformClick()
+        Dim page = CType(Assert.Single(preview.GetPreviewPageInfo()).Image, Bitmap)
+        ' The house's left wall, at x = 80 of 400 in the picture, drawn 765 wide from x = 20.
+        Dim wallX = CInt(20 + 80 * 765 / 400)
+        Assert.Equal(Color.Black.ToArgb(), page.GetPixel(wallX, 300).ToArgb())
+    End Sub
 End Class
