@@ -87,14 +87,32 @@ Public Class Form1Tests
         Assert.Equal(Color.White.ToArgb(), filled.GetPixel(200, 120).ToArgb())
     End Sub
 
-    <Fact>
-    Public Sub PrintDrawsThePictureOnOnePageAt85PercentOfTheBox()
-        CType(Ctl("ListBox1"), ListBox).SelectedIndex = 1
+    Private Function PrintedPage() As Bitmap
         Dim document = CType(GetType(Form1).GetProperty("PrintDocument1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Printing.PrintDocument)
         Dim preview As New Printing.PreviewPrintController()
         document.PrintController = preview
         CType(Ctl("Button2"), Button).PerformClick()
-        Dim page = CType(Assert.Single(preview.GetPreviewPageInfo()).Image, Bitmap)
+        Return CType(Assert.Single(preview.GetPreviewPageInfo()).Image, Bitmap)
+    End Function
+
+    <Fact>
+    Public Sub WithNoPictureAClickFillsNothingAndPrintGivesABlankPage()
+        Dim box = CType(Ctl("PictureBox1"), PictureBox)
+        Raise(Swatch(7), "OnClick", EventArgs.Empty)
+        Raise(box, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 300, 0))
+        Assert.Null(box.Image)
+        Dim page = PrintedPage()
+        For x = 0 To page.Width - 1 Step 7
+            For y = 0 To page.Height - 1 Step 7
+                Assert.Equal(Color.White.ToArgb(), page.GetPixel(x, y).ToArgb())
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PrintDrawsThePictureOnOnePageAt85PercentOfTheBox()
+        CType(Ctl("ListBox1"), ListBox).SelectedIndex = 1
+        Dim page = PrintedPage()
         ' The house's left wall, at x = 80 of 400 in the picture, drawn 765 wide from x = 20.
         Dim wallX = CInt(20 + 80 * 765 / 400)
         Assert.Equal(Color.Black.ToArgb(), page.GetPixel(wallX, 300).ToArgb())
