@@ -155,6 +155,7 @@ Public Class Form1
             Line = sr.ReadLine()
             Ln += 1
         Loop
+        sr.Close()
     End Sub
 
     ''' <summary>
@@ -174,6 +175,7 @@ Public Class Form1
             Line = sr.ReadLine()
             Ln += 1
         Loop
+        sr.Close()
         Dim gazoumax As Integer
         gazoumax = Ln - 1
         For i = 0 To gazoumax Step 1
@@ -229,6 +231,7 @@ Public Class Form1
         '  ハンイシテイ
         '描画するBitmap作成
         Dim bmp As New Bitmap(myPic.Image)
+        Dim filled As Bitmap
         Using g As Graphics = Graphics.FromImage(bmp)
 
             Dim hDC As IntPtr = CreateCompatibleDC(g.GetHdc())
@@ -250,7 +253,7 @@ Public Class Form1
 
 
             ' The filled pixels are copied out here, before hBmp is deleted below.
-            bmp = Bitmap.FromHbitmap(hBmp)
+            filled = Bitmap.FromHbitmap(hBmp)
 
             ' The original objects are restored first, because GDI objects still selected into a
             ' DC should not be deleted.
@@ -262,7 +265,11 @@ Public Class Form1
 
             g.ReleaseHdc()
         End Using
-        myPic.Image = New Bitmap(bmp)
+        Dim before As Image = myPic.Image
+        myPic.Image = New Bitmap(filled)
+        before.Dispose()
+        filled.Dispose()
+        bmp.Dispose()
     End Sub
 
 End Class
