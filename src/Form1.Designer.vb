@@ -34,7 +34,7 @@ Partial Class Form1
         '
         'PictureBox1
         '
-        Me.PictureBox1.Anchor = CType(0, System.Windows.Forms.AnchorStyles)
+        Me.PictureBox1.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.PictureBox1.BackColor = System.Drawing.Color.LavenderBlush
         Me.PictureBox1.Location = New System.Drawing.Point(139, 90)
         Me.PictureBox1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
