@@ -245,11 +245,11 @@ Public Class Form1
 
 
             Dim tansyoku As Integer
-            tansyoku = GetPixel(hDC, mPos.X - 0, mPos.Y + 0)
+            tansyoku = GetPixel(hDC, mPos.X, mPos.Y)
             ' Fill type 0 is a border fill: it spreads from the point until it meets pixels of the
             ' given colour, here black, so outlines must be pure black to stop it. The brush
             ' selected into hDC supplies the fill colour.
-            ExtFloodFill(hDC, mPos.X - 0, mPos.Y + 0, RGB(0, 0, 0), 0)
+            ExtFloodFill(hDC, mPos.X, mPos.Y, RGB(0, 0, 0), 0)
 
 
             ' The filled pixels are copied out here, before hBmp is deleted below.
