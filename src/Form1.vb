@@ -44,7 +44,7 @@ Public Class Form1
     End Function
 
 
-    Private testLabel() As Label
+    Private colorLabel() As Label
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FLDataInp()
@@ -52,27 +52,27 @@ Public Class Form1
         ' Any value of 50 or more means no swatch is marked, so the first click resets no border.
         beforeIndex = 100
 
-        testLabel = New Label(49) {}
+        colorLabel = New Label(49) {}
         Me.SuspendLayout()
-        For i As Integer = 0 To testLabel.Length - 1 Step 1
-            testLabel(i) = New Label()
-            testLabel(i).Name = "Button" & i.ToString()
-            testLabel(i).Size = New Size(30, 30)
+        For i As Integer = 0 To colorLabel.Length - 1 Step 1
+            colorLabel(i) = New Label()
+            colorLabel(i).Name = "Button" & i.ToString()
+            colorLabel(i).Size = New Size(30, 30)
 
             ' 25 swatches per row, 30 wide, rows 31 apart: i = 26 sits at (180, 31).
-            testLabel(i).Location = New Point((i Mod 25) * 30 + 150, (i \ 25) * 31)
+            colorLabel(i).Location = New Point((i Mod 25) * 30 + 150, (i \ 25) * 31)
 
 
             ' The R, G and B strings from COL.DAT are converted to Integer here, and each must be
             ' 0–255.
-            testLabel(i).BackColor = Color.FromArgb(iroban(i, 0), iroban(i, 1), iroban(i, 2))
+            colorLabel(i).BackColor = Color.FromArgb(iroban(i, 0), iroban(i, 1), iroban(i, 2))
 
-            testLabel(i).BorderStyle = BorderStyle.FixedSingle
-            AddHandler testLabel(i).Click, AddressOf testLabel_Click
+            colorLabel(i).BorderStyle = BorderStyle.FixedSingle
+            AddHandler colorLabel(i).Click, AddressOf colorLabel_Click
 
         Next
 
-        Me.Controls.AddRange(testLabel)
+        Me.Controls.AddRange(colorLabel)
         Me.ResumeLayout(False)
 
         Me.Width = 1100
@@ -109,13 +109,13 @@ Public Class Form1
     End Sub
 
 
-    Private Sub testLabel_Click(sender As Object, e As EventArgs)
+    Private Sub colorLabel_Click(sender As Object, e As EventArgs)
         ' Painting stays off until a swatch is chosen.
         frgPset = True
-        If (beforeIndex < 50) Then testLabel(beforeIndex).BorderStyle = BorderStyle.FixedSingle
+        If (beforeIndex < 50) Then colorLabel(beforeIndex).BorderStyle = BorderStyle.FixedSingle
 
-        Dim index As Integer = Array.IndexOf(testLabel, sender)
-        testLabel(index).BorderStyle = BorderStyle.Fixed3D
+        Dim index As Integer = Array.IndexOf(colorLabel, sender)
+        colorLabel(index).BorderStyle = BorderStyle.Fixed3D
         beforeIndex = index
         iro0 = index
 
